@@ -8,11 +8,24 @@ Imports Xunit
 Public Class RichTextLabelTest
 
     <Fact>
-    Public Sub UnknownResourceNameThrowsAndKeepsTheName()
+    Public Sub UnknownResourceNameThrowsAndKeepsTheNameAndText()
         Using label As New RichTextLabel
-            label.RtfResourceName = Nothing
+            label.RtfResourceName = "RichTextLabelDemoVB.Text2.rtf"
+            Dim shown As String = label.Controls(0).Text
+
             Assert.Throws(Of ArgumentException)(Sub() label.RtfResourceName = "RichTextLabelDemoVB.Missing.rtf")
+            Assert.Equal("RichTextLabelDemoVB.Text2.rtf", label.RtfResourceName)
+            Assert.Equal(shown, label.Controls(0).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NothingClearsTheTextAndTheName()
+        Using label As New RichTextLabel
+            label.RtfResourceName = "RichTextLabelDemoVB.Text2.rtf"
+            label.RtfResourceName = Nothing
             Assert.Null(label.RtfResourceName)
+            Assert.Equal("", label.Controls(0).Text)
         End Using
     End Sub
 
