@@ -51,18 +51,18 @@ Public Class RichTextLabel
                 m_RtfResourceName = Nothing
             Else
                 assm = Me.GetType.Assembly
-                Dim is_ As Stream = assm.GetManifestResourceStream(Value)
+                Dim rtfStream As Stream = assm.GetManifestResourceStream(Value)
 
                 ' GetManifestResourceStream returns Nothing for an unknown name; throwing here
                 ' leaves the previous name and text unchanged.
-                If is_ Is Nothing Then
+                If rtfStream Is Nothing Then
                     Throw New ArgumentException("RTF resource '" & Value & "' doesn't exist.")
                 End If
 
                 m_RtfResourceName = Value
 
-                Me.RichTextBox1.LoadFile(is_, RichTextBoxStreamType.RichText)
-                is_.Close()
+                Me.RichTextBox1.LoadFile(rtfStream, RichTextBoxStreamType.RichText)
+                rtfStream.Close()
 
                 ' Placeholders are filled after loading, from this control's own assembly
                 ' attributes, so each new resource is substituted afresh.
@@ -81,12 +81,12 @@ Public Class RichTextLabel
         Public AttrProp As PropertyInfo
 
         Public Sub New(ByVal attrType As Type, ByVal propName As String)
-            Debug.Assert(attrType Is Nothing = False)
-            Debug.Assert(propName Is Nothing = False)
+            Debug.Assert(attrType IsNot Nothing)
+            Debug.Assert(propName IsNot Nothing)
 
             Me.AttrType = attrType
             Me.AttrProp = attrType.GetProperty(propName, BindingFlags.Public Or BindingFlags.Instance)
-            Debug.Assert(Me.AttrProp Is Nothing = False)
+            Debug.Assert(Me.AttrProp IsNot Nothing)
         End Sub
     End Class
 
